@@ -322,7 +322,7 @@ Public Class frmMain
         End If
 
         ' Cancel returns before the library is called, so no file is touched.
-        If MsgBox(strInfo, MsgBoxStyle.OKCancel + MsgBoxStyle.Information, gstrProgName + " :") = MsgBoxResult.Cancel Then
+        If MsgBox(strInfo, MsgBoxStyle.OKCancel Or MsgBoxStyle.Information, gstrProgName + " :") = MsgBoxResult.Cancel Then
             Exit Sub
         End If
 
@@ -332,9 +332,9 @@ Public Class frmMain
         ' The result is compared as four characters, so "OK" needs its two trailing spaces. Any
         ' other value, including an empty one, is shown as an error.
         If strRC = "OK  " Then
-            MsgBox(strMessage, MsgBoxStyle.OKOnly + MsgBoxStyle.Information, gstrProgName + " :")
+            MsgBox(strMessage, MsgBoxStyle.OKOnly Or MsgBoxStyle.Information, gstrProgName + " :")
         Else
-            MsgBox("CODING1-Error: " + strRC, MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, gstrProgName + " :")
+            MsgBox("CODING1-Error: " + strRC, MsgBoxStyle.OKOnly Or MsgBoxStyle.Critical, gstrProgName + " :")
         End If
         Me.Cursor = Cursors.Default
     End Sub
@@ -353,7 +353,7 @@ Public Class frmMain
         ' This check runs in both modes. In key file mode both boxes were cleared, so they are
         ' equal and the check passes.
         If txtKeyAgain.Text <> txtKey.Text Then
-            MsgBox(strMessage, MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation, gstrProgName + " :")
+            MsgBox(strMessage, MsgBoxStyle.OKOnly Or MsgBoxStyle.Exclamation, gstrProgName + " :")
             Exit Function
         End If
 
@@ -365,7 +365,7 @@ Public Class frmMain
             End If
             ' The six-character minimum applies only to a typed key, not to a key file.
             If Microsoft.VisualBasic.Len(txtKey.Text) < 6 Then
-                MsgBox(strMessage, MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation, gstrProgName + " :")
+                MsgBox(strMessage, MsgBoxStyle.OKOnly Or MsgBoxStyle.Exclamation, gstrProgName + " :")
                 Exit Function
             End If
         End If
@@ -378,7 +378,7 @@ Public Class frmMain
         ' Paths are compared without regard to case. Or evaluates all three comparisons. In
         ' keyword mode strKeyFile is empty, so only the log and input files can clash.
         If strToEnDecrypt.ToUpper = strKeyFile.ToUpper Or strToEnDecrypt.ToUpper = strLogFile.ToUpper Or strKeyFile.ToUpper = strLogFile.ToUpper Then
-            MsgBox(strMessage, MsgBoxStyle.OKOnly + MsgBoxStyle.Exclamation, gstrProgName + " :")
+            MsgBox(strMessage, MsgBoxStyle.OKOnly Or MsgBoxStyle.Exclamation, gstrProgName + " :")
             Exit Function
         End If
         Validates = True
@@ -412,7 +412,7 @@ Public Class frmMain
         Dim strTest As String = Microsoft.VisualBasic.Mid(strPath, 1, lngPos)
         strDllPath = strTest + "CODING1.dll"
         If Dir(strDllPath).ToUpper <> "CODING1.DLL" Then
-            MsgBox("CODING1.dll not found!", MsgBoxStyle.OKOnly + MsgBoxStyle.Critical, gstrProgName + " :")
+            MsgBox("CODING1.dll not found!", MsgBoxStyle.OKOnly Or MsgBoxStyle.Critical, gstrProgName + " :")
             Me.Close()
             Exit Sub
         End If
