@@ -50,6 +50,8 @@ Public Class FormDriver
     Public Shared Function Choose(path As String) As Action(Of Form)
         Return Sub(dialog)
                    Dim names = AllControls(dialog).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                   ' The box's history would turn a path that differs only in case into the one it holds.
+                   names.Items.Clear()
                    names.Text = path
                    CType(dialog.AcceptButton, Button).PerformClick()
                End Sub
@@ -73,7 +75,8 @@ Public Class FormDriver
             Dim message = dialog.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
             If message IsNot Nothing Then Messages.Add(CStr(message.GetValue(dialog)))
             ' A dialog nobody expected is closed, so that a broken job fails instead of hanging.
-            If answers.Count > 0 Then answers.Dequeue()(dialog) Else dialog.Close()
+            ' The answer runs after this tick, so that a dialog it opens in turn gets its own.
+            If answers.Count > 0 Then dialog.BeginInvoke(answers.Dequeue(), dialog) Else dialog.Close()
         Next
     End Sub
 
