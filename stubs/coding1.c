@@ -32,7 +32,7 @@ static unsigned char *read_file(const char *path, long *len)
 }
 
 /* Derives the AES key and IV from the key bytes and runs the cipher over data in place. */
-static int crypt(unsigned char *data, long len, const unsigned char *key, long keylen, int enc)
+static int apply_cipher(unsigned char *data, long len, const unsigned char *key, long keylen, int enc)
 {
     unsigned char hash[64];
     int outl = 0, ok;
@@ -55,7 +55,7 @@ static const char *run(const char *input, int enc, const char *kind, const char 
         return "E004";
     if ((data = read_file(input, &len)) == NULL)
         rc = "E003";
-    else if (!crypt(data, len, keybytes, keylen, enc))
+    else if (!apply_cipher(data, len, keybytes, keylen, enc))
         rc = "E006";
     else if ((f = fopen(input, "wb")) == NULL)
         rc = "E003";
