@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Opens frmMain as the program does and drives it as a user would: it finds the controls by name,
 ''' clicks them, and answers the message boxes and file dialogs the form opens. Under Mono those are
