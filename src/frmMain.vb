@@ -32,21 +32,21 @@ Public Class frmMain
     ByRef Key As CI255)
 
     ''' <summary>
-    ''' The layout and size must match what CODING1.dll reads for its four-character arguments.
-    ''' Change them only together with the library.
+    ''' The layout and size must match what CODING1.dll reads for its four-character arguments:
+    ''' the four characters inline, then a NUL. Change them only together with the library.
     ''' </summary>
     <StructLayout(LayoutKind.Sequential, Size:=5)> _
     Private Structure CI4
-        <MarshalAs(UnmanagedType.LPStr, SizeConst:=4)> Dim str4 As String
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=5)> Dim str4 As String
     End Structure
 
     ''' <summary>
-    ''' The layout and size must match the library's 255-character arguments. The key text boxes are
-    ''' limited to 255 characters to fit.
+    ''' The layout and size must match the library's 255-character arguments: the characters inline,
+    ''' then a NUL. The key text boxes are limited to 255 characters to fit.
     ''' </summary>
     <StructLayout(LayoutKind.Sequential, Size:=256)> _
     Private Structure CI255
-        <MarshalAs(UnmanagedType.LPStr, SizeConst:=255)> Dim str255 As String
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=256)> Dim str255 As String
     End Structure
 
 #End Region
@@ -189,7 +189,7 @@ Public Class frmMain
                 ' Dir returns the name only for a file that exists, so the start folder is set
                 ' only when the chosen input file is still there.
                 If Dir(strToEnDecrypt).ToUpper = strTest.ToUpper Then
-                    saveFileDlg.InitialDirectory = strToEnDecrypt
+                    saveFileDlg.InitialDirectory = Microsoft.VisualBasic.Mid(strToEnDecrypt, 1, lngPos)
                 End If
             End If
         End If
@@ -220,7 +220,7 @@ Public Class frmMain
             If lngPos <> 0 Then
                 Dim strTest As String = Microsoft.VisualBasic.Mid(strToEnDecrypt, lngPos + 1, Microsoft.VisualBasic.Len(strToEnDecrypt) - lngPos)
                 If Dir(strToEnDecrypt).ToUpper = strTest.ToUpper Then
-                    openFileDlg.InitialDirectory = strToEnDecrypt
+                    openFileDlg.InitialDirectory = Microsoft.VisualBasic.Mid(strToEnDecrypt, 1, lngPos)
                 End If
             End If
         End If

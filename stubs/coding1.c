@@ -4,7 +4,8 @@
  * CODINGCall in src/frmMain.vb), not the real library: it encrypts or decrypts a file in place
  * with AES-256 in CFB mode from OpenSSL's libcrypto, and appends a line to a log file.
  *
- * Every argument points to a structure holding one pointer to a NUL-terminated string.
+ * Every argument points to a structure holding its string inline and NUL-terminated: four
+ * characters for Language, Action and KeyKind, up to 255 for the others.
  * The result ("OK  " or an error code) is written into the key argument's own buffer.
  */
 #include <stdio.h>
@@ -13,7 +14,8 @@
 #include <time.h>
 #include <openssl/evp.h>
 
-typedef struct { char *str; } CI;
+typedef struct { char str[5]; } CI4;
+typedef struct { char str[256]; } CI255;
 
 /* Reads a whole file; returns NULL when it cannot be read. */
 static unsigned char *read_file(const char *path, long *len)
@@ -71,14 +73,13 @@ static const char *run(const char *input, int enc, const char *kind, const char 
     return rc;
 }
 
-void CODING1(CI *language, CI *logfile, CI *inputfile, CI *action, CI *keykind, CI *key)
+void CODING1(CI4 *language, CI255 *logfile, CI255 *inputfile, CI4 *action, CI4 *keykind, CI255 *key)
 {
     int german = strcmp(language->str, "0001") == 0;
     int enc = strcmp(action->str, "0001") == 0;
     const char *rc;
     char stamp[32];
     time_t now = time(NULL);
-    size_t n;
     FILE *log = fopen(logfile->str, "a");
 
     if (log == NULL)
@@ -98,9 +99,6 @@ void CODING1(CI *language, CI *logfile, CI *inputfile, CI *action, CI *keykind, 
         fclose(log);
     }
 
-    /* The result goes into the key's own buffer, which is only as long as the key. */
-    n = strlen(key->str);
-    memcpy(key->str, rc, n < 4 ? n : 4);
-    if (n > 4)
-        key->str[4] = '\0';
+    /* The result goes into the key's own buffer: four characters and the closing NUL. */
+    memcpy(key->str, rc, 5);
 }
