@@ -185,10 +185,10 @@ Public Class frmMain
             If lngPos <> 0 Then
                 ' This takes the file name after the last backslash. For example, "C:\data\a.txt"
                 ' gives lngPos 8 and "a.txt".
-                Dim strTest As String = Microsoft.VisualBasic.Mid(strToEnDecrypt, lngPos + 1, Microsoft.VisualBasic.Len(strToEnDecrypt) - lngPos)
+                Dim strFileName As String = Microsoft.VisualBasic.Mid(strToEnDecrypt, lngPos + 1, Microsoft.VisualBasic.Len(strToEnDecrypt) - lngPos)
                 ' Dir returns the name only for a file that exists, so the start folder is set
                 ' only when the chosen input file is still there.
-                If Dir(strToEnDecrypt).ToUpper = strTest.ToUpper Then
+                If Dir(strToEnDecrypt).ToUpper = strFileName.ToUpper Then
                     saveFileDlg.InitialDirectory = Microsoft.VisualBasic.Mid(strToEnDecrypt, 1, lngPos)
                 End If
             End If
@@ -218,8 +218,8 @@ Public Class frmMain
         If IsNothing(strToEnDecrypt) = False Then
             lngPos = InStrRev(strToEnDecrypt, "\")
             If lngPos <> 0 Then
-                Dim strTest As String = Microsoft.VisualBasic.Mid(strToEnDecrypt, lngPos + 1, Microsoft.VisualBasic.Len(strToEnDecrypt) - lngPos)
-                If Dir(strToEnDecrypt).ToUpper = strTest.ToUpper Then
+                Dim strFileName As String = Microsoft.VisualBasic.Mid(strToEnDecrypt, lngPos + 1, Microsoft.VisualBasic.Len(strToEnDecrypt) - lngPos)
+                If Dir(strToEnDecrypt).ToUpper = strFileName.ToUpper Then
                     openFileDlg.InitialDirectory = Microsoft.VisualBasic.Mid(strToEnDecrypt, 1, lngPos)
                 End If
             End If
@@ -259,8 +259,7 @@ Public Class frmMain
                 ' The log defaults to the input file's folder, e.g. "C:\data\a.txt" gives
                 ' "C:\data\CODING1Log.txt". Picking a new input file replaces any log chosen
                 ' earlier.
-                Dim str As String = Microsoft.VisualBasic.Mid(strToEnDecrypt, 1, lngPos)
-                strLogFile = str + "CODING1Log.txt"
+                strLogFile = Microsoft.VisualBasic.Mid(strToEnDecrypt, 1, lngPos) + "CODING1Log.txt"
                 txtLogfile.Text = strLogFile
             End If
 
@@ -409,8 +408,7 @@ Public Class frmMain
         ' file, so the comparison fails and the form closes.
         strPath = Application.ExecutablePath
         lngPos = InStrRev(strPath, "\")
-        Dim strTest As String = Microsoft.VisualBasic.Mid(strPath, 1, lngPos)
-        strDllPath = strTest + "CODING1.dll"
+        strDllPath = Microsoft.VisualBasic.Mid(strPath, 1, lngPos) + "CODING1.dll"
         If Dir(strDllPath).ToUpper <> "CODING1.DLL" Then
             MsgBox("CODING1.dll not found!", MsgBoxStyle.OKOnly Or MsgBoxStyle.Critical, gstrProgName + " :")
             Me.Close()
